@@ -1,0 +1,63 @@
+Partial Class Diagnostics
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents CDC_PORT As System.Windows.Forms.TextBox
+    Friend WithEvents FrmVer As System.Windows.Forms.TextBox
+    Friend WithEvents TXBuffer As System.Windows.Forms.RichTextBox
+    Friend WithEvents GroupBox26 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox27 As System.Windows.Forms.GroupBox
+    Friend WithEvents RXBuffer As System.Windows.Forms.RichTextBox
+    Friend WithEvents ClearBuffer As System.Windows.Forms.Button
+    Friend WithEvents SynchDateTime As System.Windows.Forms.Button
+    Friend WithEvents LoadRecord As System.Windows.Forms.Button
+    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents LCD_BRTLEVEL As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox28 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox30 As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox29 As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBox9 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox31 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox32 As System.Windows.Forms.GroupBox
+    Friend WithEvents WriteSN As System.Windows.Forms.Button
+    Friend WithEvents HCHOSN As System.Windows.Forms.TextBox
+    Friend WithEvents PROID_H As System.Windows.Forms.NumericUpDown
+    Friend WithEvents PROID_M As System.Windows.Forms.NumericUpDown
+    Friend WithEvents PROID_L As System.Windows.Forms.TextBox
+    Friend WithEvents PMSN_H As System.Windows.Forms.NumericUpDown
+    Friend WithEvents PMSN_M As System.Windows.Forms.NumericUpDown
+    Friend WithEvents PMSN_L As System.Windows.Forms.NumericUpDown
+    Friend WithEvents UpdateAll As System.Windows.Forms.Button
+    Friend WithEvents ProgramFirmware As System.Windows.Forms.Button
+    Friend WithEvents ConfigureAll As System.Windows.Forms.Button
+    Friend WithEvents ProductID As System.Windows.Forms.TextBox
+    Friend WithEvents PMModuleSN As System.Windows.Forms.TextBox
+    Friend WithEvents HCHOSensorSN As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox37 As System.Windows.Forms.GroupBox
+    Friend WithEvents Disconnect As System.Windows.Forms.Button
+    Friend WithEvents RunMsgBOX As System.Windows.Forms.RichTextBox
+    Friend WithEvents Record_ProgressBar As System.Windows.Forms.ProgressBar
+    Friend WithEvents ClearRecord As System.Windows.Forms.Button
+    Friend WithEvents LoadTestFirmware As System.Windows.Forms.Button
+    Friend WithEvents ComboBox_LowPoint As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox_HighPoint As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox39 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox40 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox38 As System.Windows.Forms.GroupBox
+    Friend WithEvents NowDateTime As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox33 As System.Windows.Forms.GroupBox
+    Friend WithEvents CAL_LOW As System.Windows.Forms.TextBox
+    Friend WithEvents CAL_HIGH As System.Windows.Forms.TextBox
+    Friend WithEvents PIDInput As System.Windows.Forms.Button
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents StopUpload As System.Windows.Forms.Button
+    Friend WithEvents GroupBox34 As System.Windows.Forms.GroupBox
+    Friend WithEvents LCDLevelBox As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox35 As System.Windows.Forms.GroupBox
+    Friend WithEvents PortSelect As System.Windows.Forms.ComboBox
+    Friend WithEvents lRBox As System.Windows.Forms.RichTextBox
+
+End Class
