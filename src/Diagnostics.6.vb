@@ -305,7 +305,7 @@ Partial Public Class Diagnostics
                             PathName = Directory.GetCurrentDirectory
                             PathName = PathName + ProgName
                             If File.Exists(PathName) Then
-                                Process.Start(PathName)
+                                System.Diagnostics.Process.Start(PathName)
                             Else
                                 MsgBox("open program tools fail!")
                             End If
