@@ -45,6 +45,7 @@ Partial Public Class Diagnostics
                 TXBuffer.Text += Hex(R(I)) + " "                        '数据格式化到文本缓冲区
             Next
             TXBuffer.Text += ControlChars.Cr                            '添加行结束
+            SerialPort1.Write(FirByte, 0, 12)
         Catch ex As Exception
             ' Every failure, including bad text input, lands here with this port message and then
             ' closes the form.
@@ -81,8 +82,6 @@ Partial Public Class Diagnostics
             For I As Int16 = 0 To 9
                 FirByte(I) = CByte(R(I))
             Next
-            ' Only this request is written to the port; the other frames are only shown in
-            ' TXBuffer.
             SerialPort1.Write(FirByte, 0, 10)
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -119,10 +118,13 @@ Partial Public Class Diagnostics
             R(10) = (L - R(11)) / 256   'MSB
 
 
+            Dim FirByte(11) As Byte
             For I As Int16 = 0 To 11
+                FirByte(I) = CByte(R(I))
                 TXBuffer.Text += Hex(R(I)) + " "                        '数据格式化到文本缓冲区
             Next
             TXBuffer.Text += ControlChars.Cr                            '添加行结束
+            SerialPort1.Write(FirByte, 0, 12)
 
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -182,10 +184,13 @@ Partial Public Class Diagnostics
             R(15) = L Mod 256           'LSB
             R(14) = (L - R(15)) / 256   'MSB
 
+            Dim FirByte(15) As Byte
             For I = 0 To 15
+                FirByte(I) = CByte(R(I))
                 TXBuffer.Text += Hex(R(I)) + " "                        '数据格式化到文本缓冲区
             Next
             TXBuffer.Text += ControlChars.Cr                            '添加行结束
+            SerialPort1.Write(FirByte, 0, 16)
 
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -208,10 +213,13 @@ Partial Public Class Diagnostics
             R(9) = L Mod 256           'LSB
             R(8) = (L - R(9)) / 256   'MSB
 
+            Dim FirByte(9) As Byte
             For I As Int16 = 0 To 9
+                FirByte(I) = CByte(R(I))
                 TXBuffer.Text += Hex(R(I)) + " "                        '数据格式化到文本缓冲区
             Next
             TXBuffer.Text += ControlChars.Cr                            '添加行结束
+            SerialPort1.Write(FirByte, 0, 10)
 
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
