@@ -1048,6 +1048,12 @@ Partial Public Class Diagnostics
         '
         Me.Timer1.Interval = 100
         '
+        'SerialPort1
+        '
+        ' Under Mono a Read of no bytes waits for the next byte instead of returning at once, which
+        ' would stall Timer1_Tick's empty read; it now gives up after 1 ms.
+        Me.SerialPort1.ReadTimeout = 1
+        '
         'Diagnostics
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
