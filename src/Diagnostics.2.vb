@@ -465,8 +465,12 @@ Partial Public Class Diagnostics
             Else
                 MsgBox("open program tools fail!")
             End If
+            ' A lost device fails the discard too; that must not stop the form from closing.
             If SerialPort1.IsOpen Then
-                SerialPort1.DiscardOutBuffer()
+                Try
+                    SerialPort1.DiscardOutBuffer()
+                Catch
+                End Try
             End If
             Me.Close()
             Me.Dispose()
