@@ -321,7 +321,8 @@ Public Class JobTests
             h.WaitFor(Function() h.Text("PMModuleSN") = "250700000256")
             h.WaitFor(Function() h.Text("TXBuffer").Contains("FC A D CC CC CC CC CC 5 F ") And h.Text("HCHOSensorSN") <> "")
             h.WaitFor(Function() h.Text("lRBox").StartsWith("Point: 20 |"))
-            Harness.Send(Harness.Frame(&HA7, 9, 1, 44, 120, 19, 136))
+            ' Bytes before the header are skipped.
+            Harness.Send({CByte(1), CByte(2)}.Concat(Harness.Frame(&HA7, 9, 1, 44, 120, 19, 136)).ToArray())
             h.WaitFor(Function() h.Text("CAL_HIGH") = "1.20ppm|5000")
             Assert.Equal("0.09ppm|300", h.Text("CAL_LOW"))
             Dim bad() As Byte = Harness.Frame(&HA7, 1, 0, 1, 100, 0, 1)
