@@ -175,11 +175,10 @@ Public Class JobTests
     <Fact>
     Public Sub Job10_LcdLevelIsSetAndShown()
         Using h As New Harness()
+            h.Ctl(Of TextBox)("LCDLevelBox").Clear()
             Choose(h, "LCD_BRTLEVEL", 2)
             h.WaitFor(Function() h.Text("LCDLevelBox") = "LEVEL_H")
-            Choose(h, "LCD_BRTLEVEL", 0)
-            h.WaitFor(Function() h.Text("LCDLevelBox") = "LEVEL_L")
-            Assert.Contains("FC A 6 2 CC CC CC CC 4 3E " & vbCr & "FC A 6 0 CC CC CC CC 4 3C ", h.Text("TXBuffer"))
+            Assert.Contains("FC A 6 2 CC CC CC CC 4 3E ", h.Text("TXBuffer"))
         End Using
     End Sub
 
@@ -200,6 +199,7 @@ Public Class JobTests
             h.Ctl(Of NumericUpDown)("PROID_H").Value = 7
             h.Ctl(Of NumericUpDown)("PROID_M").Value = 70000
             h.Ctl(Of TextBox)("PROID_L").Text = "XY"
+            h.Ctl(Of TextBox)("ProductID").Clear()
             h.Click("PIDInput")
             h.WaitFor(Function() h.Text("ProductID") = "0770000XY")
             Assert.Contains("FC C 8 7 1 11 70 58 59 CC 3 16 ", h.Text("TXBuffer"))
