@@ -12,7 +12,7 @@ Public Class Harness
     Public Answer As DialogResult = DialogResult.OK
     Private ReadOnly Closer As New Timer With {.Interval = 50}
 
-    Public Sub New(Optional connect As Boolean = True)
+    Public Sub New()
         Directory.SetCurrentDirectory(RunDir)
         ' Replies that came after the last window closed would reach this one first.
         WaitFor(Function() File.Exists("/dev/ttyUSB0"))
@@ -25,7 +25,7 @@ Public Class Harness
         Closer.Start()
         Form = New Diagnostics()
         Form.Show()
-        If connect Then WaitFor(Function() Text("RunMsgBOX") = "AIRTRACK Connected." And Text("lRBox").Contains("Point:"), 20)
+        WaitFor(Function() Text("RunMsgBOX") = "AIRTRACK Connected." And Text("lRBox").Contains("Point:"), 20)
     End Sub
 
     Private Sub CloseMessageBoxes(sender As Object, e As EventArgs)
