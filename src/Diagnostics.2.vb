@@ -395,10 +395,10 @@ Partial Public Class Diagnostics
 
             For i = 0 To 9 Step 1
                 ' Hex drops leading zeros, so 0x0A is logged as "A".
-                lRBox.Text = lRBox.Text & Hex(txpack(i)) & " "
+                lRBox.AppendText(Hex(txpack(i)) & " ")
 
             Next
-            lRBox.Text = lRBox.Text & Chr(13)
+            lRBox.AppendText(vbCrLf)
 
 
         Catch ex As Exception
@@ -447,10 +447,10 @@ Partial Public Class Diagnostics
             SerialPort1.Write(cw, 0, 10)
 
             For i = 0 To 9 Step 1
-                lRBox.Text = lRBox.Text & Hex(txpack(i)) & " "
+                lRBox.AppendText(Hex(txpack(i)) & " ")
             Next
 
-            lRBox.Text = lRBox.Text & Chr(13)
+            lRBox.AppendText(vbCrLf)
 
         Catch ex As Exception
             ' On failure, LoadDlg.exe is launched, any unsent bytes are discarded, and the form is
@@ -511,12 +511,12 @@ Partial Public Class Diagnostics
             For i = 0 To 9 Step 1
                 cw(i) = txpack(i)
                 ' The frame is logged before Write, so it appears even when sending fails.
-                TXBuffer.Text = TXBuffer.Text & Hex(txpack(i)) & " "
+                TXBuffer.AppendText(Hex(txpack(i)) & " ")
             Next
 
             SerialPort1.Write(cw, 0, 10)
 
-            TXBuffer.Text = TXBuffer.Text & Chr(13)
+            TXBuffer.AppendText(vbCrLf)
 
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

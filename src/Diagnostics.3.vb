@@ -40,10 +40,10 @@ Partial Public Class Diagnostics
                 tx2(j) = test(j)
                 ' Hex adds no leading zero, so byte &H01 is logged as "1" and the bytes of the log
                 ' are not all two digits wide.
-                TXBuffer.Text += Hex(test(j)) + " "
+                TXBuffer.AppendText(Hex(test(j)) + " ")
             Next
             SerialPort1.Write(tx2, 0, 10)         '75-11
-            TXBuffer.Text += vbCr
+            TXBuffer.AppendText(vbCrLf)
         Catch ex As Exception
             ' Any exception in the block ends up here, not only a port error, and the form closes.
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", _
@@ -72,10 +72,10 @@ Partial Public Class Diagnostics
             Dim tx2(0 To 9) As Byte
             For j = 0 To 9
                 tx2(j) = test(j)
-                TXBuffer.Text += Hex(test(j)) + " "
+                TXBuffer.AppendText(Hex(test(j)) + " ")
             Next
             SerialPort1.Write(tx2, 0, 10)         '75-16
-            TXBuffer.Text += vbCr
+            TXBuffer.AppendText(vbCrLf)
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", _
             MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -101,9 +101,9 @@ Partial Public Class Diagnostics
             test(8) = (cs - test(9)) / 256
 
             For j = 0 To 9
-                TXBuffer.Text += Hex(test(j)) + " "
+                TXBuffer.AppendText(Hex(test(j)) + " ")
             Next
-            TXBuffer.Text += vbCr
+            TXBuffer.AppendText(vbCrLf)
 
             Dim tx2(0 To 9) As Byte
             For j = 0 To 9
@@ -176,9 +176,9 @@ Partial Public Class Diagnostics
             Dim tx2(0 To 9) As Byte
             For j = 0 To 9
                 tx2(j) = test(j)
-                TXBuffer.Text += Hex(test(j)) + " "
+                TXBuffer.AppendText(Hex(test(j)) + " ")
             Next
-            TXBuffer.Text += vbCr
+            TXBuffer.AppendText(vbCrLf)
             SerialPort1.Write(tx2, 0, 10)
 
         Catch ex As Exception
@@ -212,9 +212,9 @@ Partial Public Class Diagnostics
             Dim tx2(0 To 9) As Byte
             For j = 0 To 9
                 tx2(j) = test(j)
-                TXBuffer.Text += Hex(test(j)) + " "
+                TXBuffer.AppendText(Hex(test(j)) + " ")
             Next
-            TXBuffer.Text += vbCr
+            TXBuffer.AppendText(vbCrLf)
             SerialPort1.Write(tx2, 0, 10)
 
         Catch ex As Exception
@@ -244,9 +244,9 @@ Partial Public Class Diagnostics
             test(8) = (cs - test(9)) / 256
 
             For j = 0 To 9
-                TXBuffer.Text += Hex(test(j)) + " "
+                TXBuffer.AppendText(Hex(test(j)) + " ")
             Next
-            TXBuffer.Text += vbCr
+            TXBuffer.AppendText(vbCrLf)
 
             Dim txbyte(0 To 9) As Byte
             For j = 0 To 9
@@ -278,9 +278,9 @@ Partial Public Class Diagnostics
             test(8) = (cs - test(9)) / 256
 
             For j = 0 To 9
-                TXBuffer.Text += Hex(test(j)) + " "
+                TXBuffer.AppendText(Hex(test(j)) + " ")
             Next
-            TXBuffer.Text += vbCr
+            TXBuffer.AppendText(vbCrLf)
 
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", _

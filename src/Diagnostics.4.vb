@@ -42,9 +42,9 @@ Partial Public Class Diagnostics
                 FirByte(I) = CByte(R(I))
                 ' Hex does not pad with zeros, so a byte below &H10 shows as one digit; 12 shows
                 ' as C.
-                TXBuffer.Text += Hex(R(I)) + " "                        '数据格式化到文本缓冲区
+                TXBuffer.AppendText(Hex(R(I)) + " ")                        '数据格式化到文本缓冲区
             Next
-            TXBuffer.Text += ControlChars.Cr                            '添加行结束
+            TXBuffer.AppendText(ControlChars.CrLf)                            '添加行结束
             SerialPort1.Write(FirByte, 0, 12)
         Catch ex As Exception
             ' Every failure, including bad text input, lands here with this port message and then
@@ -74,9 +74,9 @@ Partial Public Class Diagnostics
             R(8) = (L - R(9)) / 256   'MSB
 
             For I As Int16 = 0 To 9
-                TXBuffer.Text += Hex(R(I)) + " "                        '数据格式化到文本缓冲区
+                TXBuffer.AppendText(Hex(R(I)) + " ")                        '数据格式化到文本缓冲区
             Next
-            TXBuffer.Text += ControlChars.Cr                            '添加行结束
+            TXBuffer.AppendText(ControlChars.CrLf)                            '添加行结束
             Dim FirByte(9) As Byte
             ' SerialPort.Write needs a Byte array, so the untyped Array is copied first.
             For I As Int16 = 0 To 9
@@ -121,9 +121,9 @@ Partial Public Class Diagnostics
             Dim FirByte(11) As Byte
             For I As Int16 = 0 To 11
                 FirByte(I) = CByte(R(I))
-                TXBuffer.Text += Hex(R(I)) + " "                        '数据格式化到文本缓冲区
+                TXBuffer.AppendText(Hex(R(I)) + " ")                        '数据格式化到文本缓冲区
             Next
-            TXBuffer.Text += ControlChars.Cr                            '添加行结束
+            TXBuffer.AppendText(ControlChars.CrLf)                            '添加行结束
             SerialPort1.Write(FirByte, 0, 12)
 
         Catch ex As Exception
@@ -149,9 +149,9 @@ Partial Public Class Diagnostics
             R(8) = (L - R(9)) / 256   'MSB
 
             For I As Int16 = 0 To 9
-                TXBuffer.Text += Hex(R(I)) + " "                        '数据格式化到文本缓冲区
+                TXBuffer.AppendText(Hex(R(I)) + " ")                        '数据格式化到文本缓冲区
             Next
-            TXBuffer.Text += ControlChars.Cr                            '添加行结束
+            TXBuffer.AppendText(ControlChars.CrLf)                            '添加行结束
 
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -187,9 +187,9 @@ Partial Public Class Diagnostics
             Dim FirByte(15) As Byte
             For I = 0 To 15
                 FirByte(I) = CByte(R(I))
-                TXBuffer.Text += Hex(R(I)) + " "                        '数据格式化到文本缓冲区
+                TXBuffer.AppendText(Hex(R(I)) + " ")                        '数据格式化到文本缓冲区
             Next
-            TXBuffer.Text += ControlChars.Cr                            '添加行结束
+            TXBuffer.AppendText(ControlChars.CrLf)                            '添加行结束
             SerialPort1.Write(FirByte, 0, 16)
 
         Catch ex As Exception
@@ -216,9 +216,9 @@ Partial Public Class Diagnostics
             Dim FirByte(9) As Byte
             For I As Int16 = 0 To 9
                 FirByte(I) = CByte(R(I))
-                TXBuffer.Text += Hex(R(I)) + " "                        '数据格式化到文本缓冲区
+                TXBuffer.AppendText(Hex(R(I)) + " ")                        '数据格式化到文本缓冲区
             Next
-            TXBuffer.Text += ControlChars.Cr                            '添加行结束
+            TXBuffer.AppendText(ControlChars.CrLf)                            '添加行结束
             SerialPort1.Write(FirByte, 0, 10)
 
         Catch ex As Exception

@@ -53,11 +53,11 @@ Partial Public Class Diagnostics
 
             For cmd = 0 To 10
                 ' Hex does not zero-pad, so 0x05 shows as "5".
-                TXBuffer.Text = TXBuffer.Text & Hex(CMD_(cmd)) & " "
+                TXBuffer.AppendText(Hex(CMD_(cmd)) & " ")
 
                 byteArray(cmd) = CMD_(cmd)
             Next cmd
-            TXBuffer.Text = TXBuffer.Text & Chr(13)
+            TXBuffer.AppendText(vbCrLf)
             SerialPort1.Write(byteArray, 0, 11)
         Catch
             ' Any failure while building or writing the frame closes the form.
@@ -94,9 +94,9 @@ Partial Public Class Diagnostics
             CMD_(8) = (CSum16 - CMD_(9)) / 256
 
             For cmd = 0 To 9
-                TXBuffer.Text = TXBuffer.Text & Hex(CMD_(cmd)) & " "
+                TXBuffer.AppendText(Hex(CMD_(cmd)) & " ")
             Next cmd
-            TXBuffer.Text = TXBuffer.Text & Chr(13)
+            TXBuffer.AppendText(vbCrLf)
             Dim bytesToSend(9) As Byte
 
             For cmd = 0 To 9

@@ -69,7 +69,7 @@ Partial Public Class Diagnostics
                 ' get_data has a fixed capacity; bytes that don't fit are dropped for this read.
                 If data_length > UBound(get_data) Then Exit For
                 ' Hex isn't zero-padded, so &H0A is echoed as "A".
-                lRBox.Text = lRBox.Text + Hex(TByte) & " "
+                lRBox.AppendText(Hex(TByte) & " ")
                 get_data(data_length) = TByte
                 data_length += 1
             Next
@@ -110,9 +110,9 @@ Partial Public Class Diagnostics
                 ' &HFF is not accepted as a command value.
                 If (cs_value = cs_calc) And (rx_buffer(2) < &HFF) Then
                     For idx = 0 To act_data_len - 1
-                        RXBuffer.Text = RXBuffer.Text + Hex(rx_buffer(idx)) + " "
+                        RXBuffer.AppendText(Hex(rx_buffer(idx)) + " ")
                     Next
-                    RXBuffer.Text = RXBuffer.Text + vbCr
+                    RXBuffer.AppendText(vbCrLf)
                     ' Any frame that passes the checksum counts as a response.
                     Response_Time = 0
                     Select Case rx_buffer(2)
@@ -160,7 +160,7 @@ Partial Public Class Diagnostics
                             Get_TestRecord()
                             Polling_Flag = True
                             Polling_Time = 0
-                            RunMsgBOX.Text = "Date" + vbTab + vbTab + "Time" + vbTab + "0.3um(pcs/l)" + vbTab + "2.5um(pcs/l)" + vbCr
+                            RunMsgBOX.Text = "Date" + vbTab + vbTab + "Time" + vbTab + "0.3um(pcs/l)" + vbTab + "2.5um(pcs/l)" + vbCrLf
                         Case 1  ' Data
                             fillChar = "0"c
                             ' Clamped so a surplus record overwrites the last row instead of
@@ -218,12 +218,12 @@ Partial Public Class Diagnostics
 
                             ' Prints YY/MM/DD HH:MM with each field padded to two digits, e.g. 5
                             ' becomes "05". Seconds are not printed.
-                            RunMsgBOX.Text += strYear.PadLeft(2, fillChar) + "/" + strMonth.PadLeft(2, fillChar) + "/" + strDay.PadLeft(2, fillChar) + vbTab + strHour.PadLeft(2, fillChar) + ":" + strMinute.PadLeft(2, fillChar) + vbTab
+                            RunMsgBOX.AppendText(strYear.PadLeft(2, fillChar) + "/" + strMonth.PadLeft(2, fillChar) + "/" + strDay.PadLeft(2, fillChar) + vbTab + strHour.PadLeft(2, fillChar) + ":" + strMinute.PadLeft(2, fillChar) + vbTab)
                             If (Sencod_d < 200) Then
                             End If
-                            RunMsgBOX.Text += CStr(co2_val) + vbTab + vbTab
-                            RunMsgBOX.Text += CStr(LR_value) + vbTab
-                            RunMsgBOX.Text += vbCr
+                            RunMsgBOX.AppendText(CStr(co2_val) + vbTab + vbTab)
+                            RunMsgBOX.AppendText(CStr(LR_value) + vbTab)
+                            RunMsgBOX.AppendText(vbCrLf)
                             record_number = record_number + 1
                             ' ProgressBar.Value may not exceed Maximum, so record_number is held
                             ' at the total.
@@ -447,9 +447,9 @@ Partial Public Class Diagnostics
                             lr2_slp = rx_buffer(12) * 256 + rx_buffer(13)
                             lr4_int = rx_buffer(15)
                             lr4_slp = rx_buffer(16) * 256 + rx_buffer(17)
-                            lRBox.Text = "Point: " + CStr(LR_pointA) + " | " + CStr(LR_pointB) + " | " + CStr(LR_pointC) + " | " + CStr(LR_pointD) + vbCr
-                            lRBox.Text += "Factor: " + CStr(LR_factor1) + " | " + CStr(LR_factor3) + " | " + CStr(LR_factor5) + vbCr
-                            lRBox.Text += "LR Setting:" + CStr(lr2_int) + " | " + CStr(lr2_slp) + "__" + CStr(lr4_int) + " | " + CStr(lr4_slp)
+                            lRBox.Text = "Point: " + CStr(LR_pointA) + " | " + CStr(LR_pointB) + " | " + CStr(LR_pointC) + " | " + CStr(LR_pointD) + vbCrLf
+                            lRBox.AppendText("Factor: " + CStr(LR_factor1) + " | " + CStr(LR_factor3) + " | " + CStr(LR_factor5) + vbCrLf)
+                            lRBox.AppendText("LR Setting:" + CStr(lr2_int) + " | " + CStr(lr2_slp) + "__" + CStr(lr4_int) + " | " + CStr(lr4_slp))
                             MessageBox.Show("Factory Set Okay!", "Factory Set", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Case &HAF ' Read Factory set 
                             ' Applied only when point A is between 9 and 99; otherwise the current
@@ -466,9 +466,9 @@ Partial Public Class Diagnostics
                                 lr2_slp = rx_buffer(12) * 256 + rx_buffer(13)
                                 lr4_int = rx_buffer(15)
                                 lr4_slp = rx_buffer(16) * 256 + rx_buffer(17)
-                                lRBox.Text = "Point: " + CStr(LR_pointA) + " | " + CStr(LR_pointB) + " | " + CStr(LR_pointC) + " | " + CStr(LR_pointD) + vbCr
-                                lRBox.Text += "Factor: " + CStr(LR_factor1) + " | " + CStr(LR_factor3) + " | " + CStr(LR_factor5) + vbCr
-                                lRBox.Text += "LR Setting:" + CStr(lr2_int) + " | " + CStr(lr2_slp) + "__" + CStr(lr4_int) + " | " + CStr(lr4_slp)
+                                lRBox.Text = "Point: " + CStr(LR_pointA) + " | " + CStr(LR_pointB) + " | " + CStr(LR_pointC) + " | " + CStr(LR_pointD) + vbCrLf
+                                lRBox.AppendText("Factor: " + CStr(LR_factor1) + " | " + CStr(LR_factor3) + " | " + CStr(LR_factor5) + vbCrLf)
+                                lRBox.AppendText("LR Setting:" + CStr(lr2_int) + " | " + CStr(lr2_slp) + "__" + CStr(lr4_int) + " | " + CStr(lr4_slp))
                             End If
                     End Select
                 End If

@@ -38,9 +38,10 @@ Public Class JobTests
             Assert.Equal("Ver: 2.16", h.Text("FrmVer"))
             Assert.Matches("^\d{7}..$", h.Text("ProductID"))
             Assert.Matches("^LEVEL_[LMH]$", h.Text("LCDLevelBox"))
-            Assert.Contains("Point: 20 | 60 | 120 | 200" & vbCr & "Factor: 12 | 15 | 110" & vbCr & "LR Setting:10 | 500__5 | 400", h.Text("lRBox"))
-            Assert.Contains("FC A 3 CC CC CC CC CC 5 5 " & vbCr & "FC A 9 CC CC CC CC CC 5 B " & vbCr & "FC A A6 CC CC CC CC CC 5 A8 " & vbCr & "FC A AF CC CC CC CC CC 5 B1 ", h.Text("TXBuffer"))
-            h.WaitFor(Function() h.Text("lRBox").Contains(ConnectFrame))
+            Assert.Contains("Point: 20 | 60 | 120 | 200" & vbCrLf & "Factor: 12 | 15 | 110" & vbCrLf & "LR Setting:10 | 500__5 | 400", h.Text("lRBox"))
+            Assert.Contains("FC A 3 CC CC CC CC CC 5 5 " & vbCrLf & "FC A 9 CC CC CC CC CC 5 B " & vbCrLf & "FC A A6 CC CC CC CC CC 5 A8 " & vbCrLf & "FC A AF CC CC CC CC CC 5 B1 ", h.Text("TXBuffer"))
+            h.WaitFor(Function() h.Ctl(Of RichTextBox)("lRBox").Lines.Count(Function(line) line.EndsWith(ConnectFrame)) >= 2)
+            Assert.All(h.Ctl(Of RichTextBox)("RXBuffer").Lines.Where(Function(line) line <> ""), Sub(line) Assert.Matches("^FC [0-9A-F ]+ $", line))
             Assert.Empty(h.Shown)
         End Using
     End Sub
@@ -90,13 +91,13 @@ Public Class JobTests
             Assert.Equal("6/6", h.Text("TextBox4"))
             Assert.Equal(6, h.Ctl(Of ProgressBar)("Record_ProgressBar").Value)
             ' One record a segment of the factory curve: zero, below A, A to B, B to C, C to D, above D.
-            Assert.Equal("26/12/14" & vbTab & "09:30" & vbTab & "1520" & vbTab & vbTab & "1" & vbTab & vbCr &
-                         "26/12/14" & vbTab & "10:00" & vbTab & "2310" & vbTab & vbTab & "18" & vbTab & vbCr &
-                         "26/12/14" & vbTab & "10:30" & vbTab & "3105" & vbTab & vbTab & "70" & vbTab & vbCr &
-                         "26/12/14" & vbTab & "11:00" & vbTab & "4120" & vbTab & vbTab & "345" & vbTab & vbCr &
-                         "26/12/14" & vbTab & "11:30" & vbTab & "5230" & vbTab & vbTab & "387" & vbTab & vbCr &
-                         "26/12/15" & vbTab & "08:00" & vbTab & "6400" & vbTab & vbTab & "728" & vbTab & vbCr,
-                         h.Text("RunMsgBOX").Split({vbCr}, 2, StringSplitOptions.None)(1))
+            Assert.Equal("26/12/14" & vbTab & "09:30" & vbTab & "1520" & vbTab & vbTab & "1" & vbTab & vbCrLf &
+                         "26/12/14" & vbTab & "10:00" & vbTab & "2310" & vbTab & vbTab & "18" & vbTab & vbCrLf &
+                         "26/12/14" & vbTab & "10:30" & vbTab & "3105" & vbTab & vbTab & "70" & vbTab & vbCrLf &
+                         "26/12/14" & vbTab & "11:00" & vbTab & "4120" & vbTab & vbTab & "345" & vbTab & vbCrLf &
+                         "26/12/14" & vbTab & "11:30" & vbTab & "5230" & vbTab & vbTab & "387" & vbTab & vbCrLf &
+                         "26/12/15" & vbTab & "08:00" & vbTab & "6400" & vbTab & vbTab & "728" & vbTab & vbCrLf,
+                         h.Text("RunMsgBOX").Split({vbCrLf}, 2, StringSplitOptions.None)(1))
             Dim lines() As String = File.ReadAllLines(RecordFile)
             Assert.Contains("Firmware Version: Ver: 2.16", lines)
             Assert.Contains("Product S/N: " & h.Text("ProductID"), lines)
@@ -119,7 +120,7 @@ Public Class JobTests
             h.Pump(1)
             Assert.Equal({Stored}, h.Shown)
             Assert.Matches("^[12]/6$", h.Text("TextBox4"))
-            Assert.Equal(CInt(h.Text("TextBox4")(0).ToString()), h.Text("RunMsgBOX").Split(vbCr(0)).Length - 2)
+            Assert.Equal(CInt(h.Text("TextBox4")(0).ToString()), h.Text("RunMsgBOX").Split({vbCrLf}, StringSplitOptions.None).Length - 2)
         End Using
     End Sub
 
@@ -189,7 +190,7 @@ Public Class JobTests
             h.WaitFor(Function() h.Text("CAL_LOW") = "0.05ppm|200")
             Choose(h, "ComboBox_HighPoint", 70)
             h.WaitFor(Function() h.Text("CAL_HIGH") = "1.50ppm|6000")
-            Assert.Contains("FC A 7 5 CC CC CC CC 4 42 " & vbCr & "FC A 7 96 CC CC CC CC 4 D3 ", h.Text("TXBuffer"))
+            Assert.Contains("FC A 7 5 CC CC CC CC 4 42 " & vbCrLf & "FC A 7 96 CC CC CC CC 4 D3 ", h.Text("TXBuffer"))
         End Using
     End Sub
 
@@ -220,7 +221,7 @@ Public Class JobTests
             h.Click("WriteSN")
             h.WaitFor(Function() h.Text("HCHOSensorSN") = "HC123456789")
             Assert.Equal("260316909060", h.Text("PMModuleSN"))
-            Assert.Contains("FC C A 1A 3 1 2 3 4 CC 2 5 " & vbCr & "FC 10 C 48 43 31 32 33 34 35 36 37 38 39 3 80 ", h.Text("TXBuffer"))
+            Assert.Contains("FC C A 1A 3 1 2 3 4 CC 2 5 " & vbCrLf & "FC 10 C 48 43 31 32 33 34 35 36 37 38 39 3 80 ", h.Text("TXBuffer"))
         End Using
     End Sub
 
@@ -286,7 +287,7 @@ Public Class JobTests
         Using h As New Harness()
             h.Ctl(Of RichTextBox)("lRBox").Clear()
             h.Click("Test")
-            Assert.Equal(ConnectFrame & vbCr, h.Text("lRBox"))
+            Assert.Equal(ConnectFrame & vbCrLf, h.Text("lRBox"))
         End Using
     End Sub
 
@@ -316,7 +317,7 @@ Public Class JobTests
             Harness.Send(Harness.Frame(&HF, 10, 20, 120, 30, 70, 130, 210, 0, 12, 1, 250, 0, 6, 1, 150))
             h.WaitFor(Function() h.Shown.Count = 1)
             Assert.Equal("Factory Set Okay!", h.Shown(0))
-            Assert.Equal("Point: 30 | 70 | 130 | 210" & vbCr & "Factor: 10 | 20 | 120" & vbCr & "LR Setting:12 | 506__6 | 406", h.Text("lRBox"))
+            Assert.Equal("Point: 30 | 70 | 130 | 210" & vbCrLf & "Factor: 10 | 20 | 120" & vbCrLf & "LR Setting:12 | 506__6 | 406", h.Text("lRBox"))
             Harness.Send(Harness.Frame(&HB, 25, 7, 0, 0, 1, 0))
             h.WaitFor(Function() h.Text("PMModuleSN") = "250700000256")
             h.WaitFor(Function() h.Text("TXBuffer").Contains("FC A D CC CC CC CC CC 5 F ") And h.Text("HCHOSensorSN") <> "")
