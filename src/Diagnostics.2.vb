@@ -246,6 +246,8 @@ Partial Public Class Diagnostics
         Disnect.Enabled = False
         If SerialPort1.IsOpen Then
             SerialPort1.Close()
+            ' Frames still waiting in get_data would be answered on the closed port.
+            data_length = 0
         End If
 
         Disnect_Flag = True

@@ -93,8 +93,6 @@ Partial Public Class Diagnostics
         ' A frame is handled once the buffer holds the skipped bytes plus the declared length,
         ' e.g. 2 junk bytes and a 7-byte frame need a data_length of at least 9.
         If data_length >= rmv_len + act_data_len And data_length > 4 Then
-            ' The whole buffer is reset, so bytes received after this frame are discarded with it.
-            data_length = 0 ' Clear the record buff data length
             ' Five bytes is the smallest frame: header, length, command and two checksum bytes.
             ' The other two checks keep the copy inside both arrays.
             frame_ok = act_data_len >= 5 And act_data_len <= rx_buffer.Length And rmv_len + act_data_len <= get_data.Length
@@ -102,6 +100,12 @@ Partial Public Class Diagnostics
                 For idx = 0 To act_data_len - 1
                     rx_buffer(idx) = get_data(idx + rmv_len)
                 Next
+                ' The bytes received after this frame move to the front of the buffer, to be
+                ' handled on the next ticks.
+                data_length -= rmv_len + act_data_len
+                Array.Copy(get_data, rmv_len + act_data_len, get_data, 0, data_length)
+            Else
+                data_length = 0 ' Clear the record buff data length
             End If
             If frame_ok AndAlso rx_buffer(0) = &HFC Then 'First bit is the Head
                 ' For a 7-byte frame the checksum is bytes 5 and 6, and cs16 covers bytes 0 to 4.
@@ -484,6 +488,8 @@ Partial Public Class Diagnostics
             If (SerialPort1.IsOpen = True) Then
                 ' PortName can only be changed while the port is closed.
                 SerialPort1.Close()
+                ' Bytes still waiting in get_data came from the port just closed.
+                data_length = 0
             End If
             Update_Port_List()
             ' One port is tried per tick. With three ports the ticks try indexes 0, 1 and 2, then
