@@ -277,10 +277,13 @@ Partial Public Class Diagnostics
             test(9) = cs Mod 256
             test(8) = (cs - test(9)) / 256
 
+            Dim tx2(0 To 9) As Byte
             For j = 0 To 9
+                tx2(j) = test(j)
                 TXBuffer.AppendText(Hex(test(j)) + " ")
             Next
             TXBuffer.AppendText(vbCrLf)
+            SerialPort1.Write(tx2, 0, 10)
 
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", _

@@ -191,6 +191,10 @@ Public Class JobTests
             Choose(h, "ComboBox_HighPoint", 70)
             h.WaitFor(Function() h.Text("CAL_HIGH") = "1.50ppm|6000")
             Assert.Contains("FC A 7 5 CC CC CC CC 4 42 " & vbCrLf & "FC A 7 96 CC CC CC CC 4 D3 ", h.Text("TXBuffer"))
+            h.Pump(0.5)
+            h.Ctl(Of TextBox)("CAL_LOW").Clear()
+            h.Form.Read_HCHO_ParameterCal()
+            h.WaitFor(Function() h.Text("CAL_LOW") = "0.05ppm|200")
         End Using
     End Sub
 
