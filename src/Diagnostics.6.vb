@@ -64,7 +64,8 @@ Partial Public Class Diagnostics
             ' does nothing.
             buffer_len = SerialPort1.BytesToRead
             Dim buffer(buffer_len - 1) As Byte
-            SerialPort1.Read(buffer, 0, buffer_len)
+            ' Read can return fewer bytes than BytesToRead gave; only those are kept.
+            ReDim Preserve buffer(SerialPort1.Read(buffer, 0, buffer_len) - 1)
             For Each TByte In buffer
                 ' get_data has a fixed capacity; bytes that don't fit are dropped for this read.
                 If data_length > UBound(get_data) Then Exit For
@@ -76,10 +77,13 @@ Partial Public Class Diagnostics
         Catch ex As Exception
         End Try
 
+        ' A frame whose handling throws is reported below, and the timer goes on.
+        Try
         rmv_len = 0
         If data_length > 0 Then
-            ' The -1 on the bound keeps get_data(n + 1) inside the array.
-            For n = 0 To Math.Min(data_length, UBound(get_data) - 1)
+            ' The search stops before the last byte received, so get_data(n + 1) is always a
+            ' received byte; a header that came last waits for its length byte.
+            For n = 0 To data_length - 2
                 If (get_data(n) = &HFC) Then
                     ' rmv_len counts junk bytes before the header; the byte after the header is
                     ' the declared frame length.
@@ -89,6 +93,12 @@ Partial Public Class Diagnostics
                     rmv_len = n + 1
                 End If
             Next
+            ' With no header among them, the bytes before the last one are dropped, so that they
+            ' can't fill get_data.
+            If rmv_len = data_length - 1 Then
+                get_data(0) = get_data(rmv_len)
+                data_length = 1
+            End If
         End If
         ' A frame is handled once the buffer holds the skipped bytes plus the declared length,
         ' e.g. 2 junk bytes and a 7-byte frame need a data_length of at least 9.
@@ -551,6 +561,9 @@ Partial Public Class Diagnostics
         'Timer Request
         Polling_Time += 1
         NowDateTime.Text = Date.Now
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Diagnostics", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End Try
         Timer1.Enabled = True
     End Sub
 End Class

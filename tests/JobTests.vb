@@ -336,6 +336,17 @@ Public Class JobTests
             h.Pump(0.5)
             Assert.Equal("0.09ppm|300", h.Text("CAL_LOW"))
             Assert.Equal(1, h.Shown.Count)
+            ' Bytes with no header among them can't fill the buffer and silence the device.
+            Harness.Send(Enumerable.Repeat(CByte(1), 1100).ToArray())
+            h.Pump(0.5)
+            Harness.Send(Harness.Frame(&HA7, 2, 0, 1, 100, 0, 1))
+            h.WaitFor(Function() h.Text("CAL_LOW") = "0.02ppm|1")
+            ' A record that a zero slope can't convert is reported, and the frames after it are handled.
+            Harness.Send(Harness.Frame(&HF, 10, 20, 120, 30, 70, 130, 210, 0, 12, 0, 0, 0, 6, 1, 150).Concat(Harness.Frame(1, 26, 12, 16, 9, 30, 0, 0, 0, 0, 0, 0, 50)).ToArray())
+            h.WaitFor(Function() h.Shown.Count = 3)
+            Assert.Equal("Attempted to divide by zero.", h.Shown(2))
+            Harness.Send(Harness.Frame(&HA7, 3, 0, 1, 100, 0, 1))
+            h.WaitFor(Function() h.Text("CAL_LOW") = "0.03ppm|1")
         End Using
     End Sub
 
