@@ -18,12 +18,14 @@ Partial Public Class Diagnostics
         Dim CMD_ As Array
         Dim outbov As String
         Dim Year, Month, Day, Hour, Minute, Second As Integer
-        Year = Date.Now.Year
-        Month = Date.Now.Month
-        Day = Date.Now.Day
-        Hour = Date.Now.Hour
-        Minute = Date.Now.Minute
-        Second = Date.Now.Second
+        ' One clock read, so the fields can't straddle a second, day or year turning over.
+        time1 = Date.Now
+        Year = time1.Year
+        Month = time1.Month
+        Day = time1.Day
+        Hour = time1.Hour
+        Minute = time1.Minute
+        Second = time1.Second
 
         Try
             CMD_ = Array.CreateInstance(GetType(Byte), 11)
