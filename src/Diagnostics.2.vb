@@ -176,6 +176,8 @@ Partial Public Class Diagnostics
             Fs.Close()
             MessageBox.Show("Test Record has been stored to " + AA, "Upload Record", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
+            ' The file is let go, so that a later export can open it again.
+            If Fs IsNot Nothing Then Fs.Close()
             ' Every failure shows one of these two messages, chosen only by whether the file
             ' exists. The function still returns True.
             If System.IO.File.Exists(myfilepath) = False Then
