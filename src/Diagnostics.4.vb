@@ -148,10 +148,13 @@ Partial Public Class Diagnostics
             R(9) = L Mod 256       'LSB
             R(8) = (L - R(9)) / 256   'MSB
 
+            Dim FirByte(9) As Byte
             For I As Int16 = 0 To 9
+                FirByte(I) = CByte(R(I))
                 TXBuffer.AppendText(Hex(R(I)) + " ")                        '数据格式化到文本缓冲区
             Next
             TXBuffer.AppendText(ControlChars.CrLf)                            '添加行结束
+            SerialPort1.Write(FirByte, 0, 10)
 
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

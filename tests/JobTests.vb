@@ -226,6 +226,9 @@ Public Class JobTests
             h.WaitFor(Function() h.Text("HCHOSensorSN") = "HC123456789")
             Assert.Equal("260316909060", h.Text("PMModuleSN"))
             Assert.Contains("FC C A 1A 3 1 2 3 4 CC 2 5 " & vbCrLf & "FC 10 C 48 43 31 32 33 34 35 36 37 38 39 3 80 ", h.Text("TXBuffer"))
+            h.Ctl(Of TextBox)("PMModuleSN").Clear()
+            h.Form.Read_PMModuleSN()
+            h.WaitFor(Function() h.Text("PMModuleSN") = "260316909060")
         End Using
     End Sub
 
