@@ -9,7 +9,6 @@ Partial Public Class Diagnostics
 
     Function crc16(ByVal crc_array As Array, ByVal crc_lenth As Short)
 
-        Dim i As Short
         Dim j As Short
         Dim k As Short
         Dim m As Short
@@ -64,15 +63,12 @@ Partial Public Class Diagnostics
 
     Function ExportXLsD()
         Dim NowTime As String
-        Dim Hour, Minite, Second, ReaNum, ReaVolA, ReaVolB As Integer
-        Dim today_day, today_month, today_year, RecTime, ErrorMsg, Caption, Time_Time, Time_Day As String
+        Dim today_day, today_month, today_year, RecTime As String
+        Dim strYear, strMonth, strDay, strHour, strMinute As String
 
-        Dim FileName As String
-        Dim file As String
-        Dim AA As String
         Dim Fs As System.IO.FileStream
         Dim file_stream As System.IO.StreamWriter
-        Dim i, j, CM_l_low, CM_l_high, firmware_InfoNew, PM1 As Integer
+        Dim i, PM03_count, PM25_raw, LR_value As Integer
         Dim myfilepath As String
 
         NowTime = DateTime.Now
@@ -89,13 +85,12 @@ Partial Public Class Diagnostics
         ' FileStream throws and the catch reports "Could not creat record file".
         myfilepath = IO.Directory.GetCurrentDirectory() & "\" & "TestRecord" & "\" & RecTime + ".xls"
 
-        AA = myfilepath
         Try
             ' The header is written only when the file is new. Each export then appends its own
             ' product S/N block.
             If System.IO.File.Exists(myfilepath) = False Then
                 'Create a new file 
-                Fs = New System.IO.FileStream(AA, IO.FileMode.Create)
+                Fs = New System.IO.FileStream(myfilepath, IO.FileMode.Create)
                 file_stream = New System.IO.StreamWriter(Fs, System.Text.Encoding.Default)
                 file_stream.WriteLine(vbTab & vbTab & vbTab & "AIR DETECTOR Test Record")
                 file_stream.WriteLine("Date & Time: " & NowTime)
@@ -105,50 +100,43 @@ Partial Public Class Diagnostics
                 Fs.Close()
             End If
 
-            Fs = New System.IO.FileStream(AA, IO.FileMode.Append)
+            Fs = New System.IO.FileStream(myfilepath, IO.FileMode.Append)
             file_stream = New System.IO.StreamWriter(Fs, System.Text.Encoding.Default)
 
             file_stream.WriteLine("Product S/N: " & ProductID.Text)
             file_stream.WriteLine("Date" & vbTab & "Time" & vbTab & "0.3um(pcs/l)" & vbTab & "2.5um(pcs/l)" & vbTab)
             For i = 0 To record_number - 1 Step 1
-                ReaNum = record_buffer(i, 0)
-                ReaVolB = record_buffer(i, 1)
-                ReaVolA = record_buffer(i, 2)
-                Second = record_buffer(i, 3)
-                Minite = record_buffer(i, 4)
-                Hour = record_buffer(i, 5)
-
                 ' Bytes 6 to 8 form a big-endian 24-bit count. Example: 01 02 03 gives 65536+512+3
                 ' = 66051.
-                CM_l_low = record_buffer(i, 6) * 256 * 256 + record_buffer(i, 7) * 256 + record_buffer(i, 8)
-                firmware_InfoNew = record_buffer(i, 9) * 256 * 256 + record_buffer(i, 10) * 256 + record_buffer(i, 11)
+                PM03_count = record_buffer(i, 6) * 256 * 256 + record_buffer(i, 7) * 256 + record_buffer(i, 8)
+                PM25_raw = record_buffer(i, 9) * 256 * 256 + record_buffer(i, 10) * 256 + record_buffer(i, 11)
                 ' The raw reading passes through a piecewise calibration split at LR_pointA to
                 ' LR_pointD. The segments cover every positive value only when A <= B <= C <= D.
-                ' If no branch matches, PM1 keeps the previous record's value.
-                If firmware_InfoNew = 0 Then
-                    PM1 = 1
+                ' If no branch matches, LR_value keeps the previous record's value.
+                If PM25_raw = 0 Then
+                    LR_value = 1
                 Else
-                    If (firmware_InfoNew > 0 And firmware_InfoNew < LR_pointA) Then
+                    If (PM25_raw > 0 And PM25_raw < LR_pointA) Then
                         ' Subtracting the remainder truncates before dividing by 10. Example: 50 *
                         ' factor 12 = 600, which gives 60.
-                        PM1 = (firmware_InfoNew * LR_factor1 - (firmware_InfoNew * LR_factor1 Mod 10)) / 10
+                        LR_value = (PM25_raw * LR_factor1 - (PM25_raw * LR_factor1 Mod 10)) / 10
                     Else
-                        If (firmware_InfoNew >= LR_pointA And firmware_InfoNew <= LR_pointB) Then
+                        If (PM25_raw >= LR_pointA And PM25_raw <= LR_pointB) Then
                             ' lr2_slp and lr4_slp must be nonzero, because Integer Mod by zero
                             ' throws. (value - lr2_int) * 1000 must also fit in an Integer.
-                            PM1 = (((firmware_InfoNew - lr2_int) * 1000 - ((firmware_InfoNew - lr2_int) * 1000 Mod lr2_slp)) / lr2_slp)
+                            LR_value = (((PM25_raw - lr2_int) * 1000 - ((PM25_raw - lr2_int) * 1000 Mod lr2_slp)) / lr2_slp)
                         Else
-                            If (firmware_InfoNew > LR_pointB And firmware_InfoNew < LR_pointC) Then
-                                PM1 = ((firmware_InfoNew - LR_pointB) * LR_factor3 - ((firmware_InfoNew - LR_pointB) * LR_factor3 Mod 10)) / 10 + 300
+                            If (PM25_raw > LR_pointB And PM25_raw < LR_pointC) Then
+                                LR_value = ((PM25_raw - LR_pointB) * LR_factor3 - ((PM25_raw - LR_pointB) * LR_factor3 Mod 10)) / 10 + 300
                             Else
-                                If (firmware_InfoNew >= LR_pointC And firmware_InfoNew <= LR_pointD) Then
-                                    PM1 = (((firmware_InfoNew + lr4_int) * 1000 - ((firmware_InfoNew + lr4_int) * 1000 Mod lr4_slp)) / lr4_slp)
+                                If (PM25_raw >= LR_pointC And PM25_raw <= LR_pointD) Then
+                                    LR_value = (((PM25_raw + lr4_int) * 1000 - ((PM25_raw + lr4_int) * 1000 Mod lr4_slp)) / lr4_slp)
                                 Else
-                                    If firmware_InfoNew > LR_pointD Then
+                                    If PM25_raw > LR_pointD Then
                                         ' The result of segment 4 is scaled by LR_factor5/100.
                                         ' Subtracting 50 offsets the rounding applied when the
                                         ' value is assigned to an Integer.
-                                        PM1 = (((((firmware_InfoNew + lr4_int) * 1000 - ((firmware_InfoNew + lr4_int) * 1000 Mod lr4_slp)) / lr4_slp) * LR_factor5 - 50) / 100)
+                                        LR_value = (((((PM25_raw + lr4_int) * 1000 - ((PM25_raw + lr4_int) * 1000 Mod lr4_slp)) / lr4_slp) * LR_factor5 - 50) / 100)
                                     End If
                                 End If
                             End If
@@ -157,24 +145,23 @@ Partial Public Class Diagnostics
                 End If
 
 
-                today_day = CStr(ReaNum)
-                today_month = CStr(ReaVolB)
-
-                today_year = CStr(ReaVolA)
-                Time_Time = CStr(Second)
-                Time_Day = CStr(Minite)
+                strYear = record_buffer(i, 0)
+                strMonth = record_buffer(i, 1)
+                strDay = record_buffer(i, 2)
+                strHour = record_buffer(i, 3)
+                strMinute = record_buffer(i, 4)
                 ' Record columns 0, 1 and 2 print as slash-separated fields, and columns 3 and 4
                 ' print as hh:mm.
-                file_stream.Write(today_day.PadLeft(2, "0") & "/" & today_month.PadLeft(2, "0") & "/" & today_year.PadLeft(2, "0") & vbTab & Time_Time.PadLeft(2, "0") & ":" & Time_Day.PadLeft(2, "0") & vbTab)
+                file_stream.Write(strYear.PadLeft(2, "0") & "/" & strMonth.PadLeft(2, "0") & "/" & strDay.PadLeft(2, "0") & vbTab & strHour.PadLeft(2, "0") & ":" & strMinute.PadLeft(2, "0") & vbTab)
 
-                file_stream.Write(CStr(CM_l_low) & vbTab)
-                file_stream.Write(CStr(PM1) & vbTab)
+                file_stream.Write(PM03_count & vbTab)
+                file_stream.Write(LR_value & vbTab)
                 file_stream.Write(vbCrLf)
 
             Next
             file_stream.Close()
             Fs.Close()
-            MessageBox.Show("Test Record has been stored to " + AA, "Upload Record", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Test Record has been stored to " + myfilepath, "Upload Record", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
             ' The file is let go, so that a later export can open it again.
             If Fs IsNot Nothing Then Fs.Close()
@@ -183,7 +170,7 @@ Partial Public Class Diagnostics
             If System.IO.File.Exists(myfilepath) = False Then
                 MessageBox.Show("Could not creat record file, please login as a admimistrator and try again!", "Creat Record File Fail", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Else
-                MessageBox.Show("Please close the record file " + AA + " first and try again", "Save Record Fail", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show("Please close the record file " + myfilepath + " first and try again", "Save Record Fail", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 
@@ -214,8 +201,6 @@ Partial Public Class Diagnostics
 
 
     Public Sub SerialPortInit()
-        Dim stopb As System.IO.Ports.StopBits
-
         ' PortName cannot be changed while the port is open, so the port is closed first.
         If Me._serialport.IsOpen = True Then
             Me._serialport.Close()
@@ -225,7 +210,7 @@ Partial Public Class Diagnostics
         Me._serialport.PortName = "COM9"  'port name
         Me._serialport.BaudRate = 9600                'baud rate
         Me._serialport.DataBits = 8            'data bits
-        Me._serialport.StopBits = stopb.One              'stop bit
+        Me._serialport.StopBits = System.IO.Ports.StopBits.One              'stop bit
         Me._serialport.Parity = System.IO.Ports.Parity.None                  'none parity 
 
         Me._serialport.Open()
@@ -290,11 +275,8 @@ Partial Public Class Diagnostics
         System.Threading.Thread.Sleep(2000)
         StartUp_Dlg.Close()
 
-        Dim LoadAppStr As String
-        LoadAppStr = "\LoadApp.exe"
         Dim DirStr As String
-        DirStr = IO.Directory.GetCurrentDirectory
-        DirStr = DirStr + LoadAppStr
+        DirStr = IO.Directory.GetCurrentDirectory + "\LoadApp.exe"
         ' LoadApp.exe is looked up in the current directory, which can differ from the application
         ' folder.
         If IO.File.Exists(DirStr) Then
@@ -361,9 +343,8 @@ Partial Public Class Diagnostics
     End Sub
 
     Public Sub Send_ConnectCmd()
-        Dim bwrite As Short
-        Dim i, XorTX As Short
-        Dim cw() As Byte
+        Dim i, cs As Short
+        Dim txbytes() As Byte
 
         Try
 
@@ -382,20 +363,20 @@ Partial Public Class Diagnostics
                 txpack(i) = &HAA
             Next
 
-            XorTX = cs16(txpack, 8)
+            cs = cs16(txpack, 8)
 
             ' The sum is split big-endian into bytes 8 and 9. Example: FC+0A+55+5*AA = 1197 =
             ' 0x04AD, so bytes 8 and 9 are 04 and AD.
-            txpack(9) = (XorTX Mod 256)
-            txpack(8) = (XorTX - txpack(9)) / 256
+            txpack(9) = (cs Mod 256)
+            txpack(8) = (cs - txpack(9)) / 256
 
-            ReDim cw(9)
+            ReDim txbytes(9)
 
 
             For i = 0 To 9 Step 1
-                cw(i) = txpack(i)
+                txbytes(i) = txpack(i)
             Next
-            SerialPort1.Write(cw, 0, 10)
+            SerialPort1.Write(txbytes, 0, 10)
 
             For i = 0 To 9 Step 1
                 ' Hex drops leading zeros, so 0x0A is logged as "A".
@@ -416,9 +397,8 @@ Partial Public Class Diagnostics
     End Sub
 
     Public Sub Send_PollingCmd()
-        Dim bwrite As Short
-        Dim i, XorTX As Short
-        Dim cw() As Byte
+        Dim i, cs As Short
+        Dim txbytes() As Byte
 
         Try
             If SerialPort1.IsOpen = False Then
@@ -437,18 +417,18 @@ Partial Public Class Diagnostics
                 txpack(i) = &HAA
             Next
 
-            XorTX = cs16(txpack, 8)
+            cs = cs16(txpack, 8)
 
-            txpack(9) = (XorTX Mod 256)
-            txpack(8) = (XorTX - txpack(9)) / 256
+            txpack(9) = (cs Mod 256)
+            txpack(8) = (cs - txpack(9)) / 256
 
-            ReDim cw(9)
+            ReDim txbytes(9)
 
 
             For i = 0 To 9 Step 1
-                cw(i) = txpack(i)
+                txbytes(i) = txpack(i)
             Next
-            SerialPort1.Write(cw, 0, 10)
+            SerialPort1.Write(txbytes, 0, 10)
 
             For i = 0 To 9 Step 1
                 lRBox.AppendText(Hex(txpack(i)) & " ")
@@ -459,11 +439,8 @@ Partial Public Class Diagnostics
         Catch ex As Exception
             ' On failure, LoadDlg.exe is launched, any unsent bytes are discarded, and the form is
             ' closed and disposed.
-            Dim LoadDlgStr As String
-            LoadDlgStr = "\LoadDlg.exe"
             Dim DirStr As String
-            DirStr = IO.Directory.GetCurrentDirectory
-            DirStr = DirStr + LoadDlgStr
+            DirStr = IO.Directory.GetCurrentDirectory + "\LoadDlg.exe"
             If IO.File.Exists(DirStr) Then
                 System.Diagnostics.Process.Start(DirStr)
             Else
@@ -484,10 +461,10 @@ Partial Public Class Diagnostics
     End Sub
 
     Public Sub Get_Firmware()
-        Dim XorTX As Short
+        Dim cs As Short
         Dim txpack As Array
         Dim i As Short
-        Dim cw() As Byte
+        Dim txbytes() As Byte
 
         Try
 
@@ -504,21 +481,21 @@ Partial Public Class Diagnostics
 
 
             ' FC+0A+03+5*CC = 1285 = 0x0505, so bytes 8 and 9 are 05 05.
-            XorTX = cs16(txpack, 8)
+            cs = cs16(txpack, 8)
 
 
-            txpack(9) = (XorTX Mod 256)
-            txpack(8) = (XorTX - txpack(9)) / 256
+            txpack(9) = (cs Mod 256)
+            txpack(8) = (cs - txpack(9)) / 256
 
-            ReDim cw(9)
+            ReDim txbytes(9)
 
             For i = 0 To 9 Step 1
-                cw(i) = txpack(i)
+                txbytes(i) = txpack(i)
                 ' The frame is logged before Write, so it appears even when sending fails.
                 TXBuffer.AppendText(Hex(txpack(i)) & " ")
             Next
 
-            SerialPort1.Write(cw, 0, 10)
+            SerialPort1.Write(txbytes, 0, 10)
 
             TXBuffer.AppendText(vbCrLf)
 
