@@ -26,29 +26,22 @@ Partial Public Class Diagnostics
         Dim cs_value As Integer
         Dim cs_calc As Integer
         Dim LR_value As Integer
-        Dim co2_val As Integer
-        Dim PM03 As Integer
-        Dim Year_d As Integer
-        Dim Month_d As Integer
-        Dim Day_d As Integer
-        Dim Hour_d As Integer
-        Dim Minute_d As Integer
-        Dim Sencod_d As Integer
+        Dim PM03_count As Integer
+        Dim PM25_raw As Integer
         Dim Result As MsgBoxResult
         Dim MsgBoxStyle As MsgBoxStyle
-        Dim MsgBoxCpation As String
+        Dim MsgBoxCaption As String
         Dim MsgBoxPrompt As String
         Dim myFrm As Startup
-        Dim ProgName As String
         Dim PathName As String
         Dim prodver As Int16
         Dim ver_major, ver_minor As Int16
         Dim levelValue As Int16
-        Dim xh0, xh1 As String
-        Dim strString, strID As String
+        Dim strHighHundredths, strHighReading As String
+        Dim strModel, strProductSN As String
         Dim strYear, strMonth, strDay, strHour, strMinute As String
-        Dim strSN, strNo As String
-        Dim strSensorModel, strSensorSN, strHD As String
+        Dim strSN, strLowHundredths, strLowReading As String
+        Dim strBatch As String
         Dim strHCHO As String
         Dim fillChar As Char = "0"
         Dim frame_ok As Boolean
@@ -185,57 +178,49 @@ Partial Public Class Diagnostics
                                 ' 17 bytes long for all of them to come from this reply.
                                 record_buffer(rec_row, idx) = rx_buffer(idx + 3)
                             Next
-                            Year_d = record_buffer(rec_row, 0)
-                            Month_d = record_buffer(rec_row, 1)
-                            Day_d = record_buffer(rec_row, 2)
-                            Hour_d = record_buffer(rec_row, 3)
-                            Minute_d = record_buffer(rec_row, 4)
-                            Sencod_d = record_buffer(rec_row, 5)
                             ' Both counts are 24-bit with the high byte first, the reverse of the
                             ' record total.
-                            co2_val = record_buffer(rec_row, 6) * &H100 * &H100 + record_buffer(rec_row, 7) * &H100 + record_buffer(rec_row, 8)
-                            PM03 = record_buffer(rec_row, 9) * &H100 * &H100 + record_buffer(rec_row, 10) * &H100 + record_buffer(rec_row, 11)
+                            PM03_count = record_buffer(rec_row, 6) * &H100 * &H100 + record_buffer(rec_row, 7) * &H100 + record_buffer(rec_row, 8)
+                            PM25_raw = record_buffer(rec_row, 9) * &H100 * &H100 + record_buffer(rec_row, 10) * &H100 + record_buffer(rec_row, 11)
                             ' A zero count is shown as 1.
-                            If (PM03 = 0) Then
+                            If (PM25_raw = 0) Then
                                 LR_value = 1
                             Else
                                 ' Piecewise curve built from the factory-set reply. The segments
                                 ' together cover every positive count, so LR_value is always
                                 ' assigned. Each (x - x Mod d) / d is a whole-number division:
-                                ' PM03 = 7 and LR_factor1 = 15 give (105 - 5) / 10 = 10.
-                                If (PM03 > 0) And (PM03 < LR_pointA) Then
-                                    LR_value = (PM03 * LR_factor1 - PM03 * LR_factor1 Mod 10) / 10
-                                ElseIf (PM03 >= LR_pointA) And (PM03 <= LR_pointB) Then
-                                    ' The slope is in thousandths: PM03 = 50, lr2_int = 20 and
+                                ' PM25_raw = 7 and LR_factor1 = 15 give (105 - 5) / 10 = 10.
+                                If (PM25_raw > 0) And (PM25_raw < LR_pointA) Then
+                                    LR_value = (PM25_raw * LR_factor1 - PM25_raw * LR_factor1 Mod 10) / 10
+                                ElseIf (PM25_raw >= LR_pointA) And (PM25_raw <= LR_pointB) Then
+                                    ' The slope is in thousandths: PM25_raw = 50, lr2_int = 20 and
                                     ' lr2_slp = 1500 give 30000 / 1500 = 20. lr2_slp and lr4_slp
                                     ' must be nonzero, or Mod throws.
-                                    LR_value = ((PM03 - lr2_int) * 1000 - (PM03 - lr2_int) * 1000 Mod lr2_slp) / lr2_slp
-                                ElseIf (PM03 > LR_pointB) And (PM03 < LR_pointC) Then
+                                    LR_value = ((PM25_raw - lr2_int) * 1000 - (PM25_raw - lr2_int) * 1000 Mod lr2_slp) / lr2_slp
+                                ElseIf (PM25_raw > LR_pointB) And (PM25_raw < LR_pointC) Then
                                     ' This segment continues from an offset of 300 above
                                     ' LR_pointB.
-                                    LR_value = (((PM03 - LR_pointB) * LR_factor3 - (PM03 - LR_pointB) * LR_factor3 Mod 10) / 10) + 300
-                                ElseIf (PM03 >= LR_pointC) And (PM03 <= LR_pointD) Then
-                                    LR_value = ((PM03 + lr4_int) * 1000 - (PM03 + lr4_int) * 1000 Mod lr4_slp) / lr4_slp
-                                ElseIf (PM03 > LR_pointD) Then
+                                    LR_value = (((PM25_raw - LR_pointB) * LR_factor3 - (PM25_raw - LR_pointB) * LR_factor3 Mod 10) / 10) + 300
+                                ElseIf (PM25_raw >= LR_pointC) And (PM25_raw <= LR_pointD) Then
+                                    LR_value = ((PM25_raw + lr4_int) * 1000 - (PM25_raw + lr4_int) * 1000 Mod lr4_slp) / lr4_slp
+                                ElseIf (PM25_raw > LR_pointD) Then
                                     ' The final /100 is not a whole-number division, and the
                                     ' result is rounded on assignment, to even on a tie. An inner
                                     ' value of 200 with LR_factor5 = 120 gives (24000 - 50) / 100
                                     ' = 239.5, stored as 240.
-                                    LR_value = ((((PM03 + lr4_int) * 1000 - (PM03 + lr4_int) * 1000 Mod lr4_slp) / lr4_slp * LR_factor5) - 50) / 100
+                                    LR_value = ((((PM25_raw + lr4_int) * 1000 - (PM25_raw + lr4_int) * 1000 Mod lr4_slp) / lr4_slp * LR_factor5) - 50) / 100
                                 End If
                             End If
-                            strYear = Year_d
-                            strMonth = Month_d
-                            strDay = Day_d
-                            strHour = Hour_d
-                            strMinute = Minute_d
+                            strYear = record_buffer(rec_row, 0)
+                            strMonth = record_buffer(rec_row, 1)
+                            strDay = record_buffer(rec_row, 2)
+                            strHour = record_buffer(rec_row, 3)
+                            strMinute = record_buffer(rec_row, 4)
 
                             ' Prints YY/MM/DD HH:MM with each field padded to two digits, e.g. 5
                             ' becomes "05". Seconds are not printed.
                             RunMsgBOX.AppendText(strYear.PadLeft(2, fillChar) + "/" + strMonth.PadLeft(2, fillChar) + "/" + strDay.PadLeft(2, fillChar) + vbTab + strHour.PadLeft(2, fillChar) + ":" + strMinute.PadLeft(2, fillChar) + vbTab)
-                            If (Sencod_d < 200) Then
-                            End If
-                            RunMsgBOX.AppendText(CStr(co2_val) + vbTab + vbTab)
+                            RunMsgBOX.AppendText(CStr(PM03_count) + vbTab + vbTab)
                             RunMsgBOX.AppendText(CStr(LR_value) + vbTab)
                             RunMsgBOX.AppendText(vbCrLf)
                             record_number = record_number + 1
@@ -284,8 +269,8 @@ Partial Public Class Diagnostics
                                 MsgBoxPrompt += "would you like to update now?"
                                 MsgBoxStyle = MsgBoxStyle.DefaultButton2 Or _
                                                MsgBoxStyle.Question Or MsgBoxStyle.YesNo
-                                MsgBoxCpation = "Update Software Process"
-                                Result = MsgBox(MsgBoxPrompt, MsgBoxStyle, MsgBoxCpation)
+                                MsgBoxCaption = "Update Software Process"
+                                Result = MsgBox(MsgBoxPrompt, MsgBoxStyle, MsgBoxCaption)
                                 If Result = MsgBoxResult.Yes Then
                                     Firmware_Upgrade()
                                 End If
@@ -313,11 +298,9 @@ Partial Public Class Diagnostics
                             ' call before it.
                             Threading.Thread.Sleep(2000)
                             myFrm.Close()
-                            ProgName = "\LoadApp.exe"
                             ' This is the process working directory, which need not be the folder
                             ' of this program.
-                            PathName = Directory.GetCurrentDirectory
-                            PathName = PathName + ProgName
+                            PathName = Directory.GetCurrentDirectory + "\LoadApp.exe"
                             If File.Exists(PathName) Then
                                 System.Diagnostics.Process.Start(PathName)
                             Else
@@ -343,7 +326,7 @@ Partial Public Class Diagnostics
                                 Configure_Flag = False
                             End If
                         Case &HA6  'Set LCD backlight level
-                            Select Case CShort(rx_buffer(3))
+                            Select Case rx_buffer(3)
                                 Case 0
                                     LCDLevelBox.Text = "LEVEL_L"
                                 Case 1
@@ -356,32 +339,32 @@ Partial Public Class Diagnostics
                             Polling_Time = 0
                         Case 7  ' Read Calibration
                             fillChar = "0"c
-                            strSN = rx_buffer(3)
-                            strNo = rx_buffer(4) * 256 + rx_buffer(5)
+                            strLowHundredths = rx_buffer(3)
+                            strLowReading = rx_buffer(4) * 256 + rx_buffer(5)
                             ' Byte 3 holds hundredths, so 5 shows "0.05ppm". The value after "|"
                             ' is bytes 4 and 5, high byte first.
-                            CAL_LOW.Text = "0." + strSN.PadLeft(2, fillChar) + "ppm|" + strNo
-                            xh0 = rx_buffer(6) Mod 100
-                            xh1 = rx_buffer(7) * 256 + rx_buffer(8)
+                            CAL_LOW.Text = "0." + strLowHundredths.PadLeft(2, fillChar) + "ppm|" + strLowReading
+                            strHighHundredths = rx_buffer(6) Mod 100
+                            strHighReading = rx_buffer(7) * 256 + rx_buffer(8)
                             ' Byte 6 holds hundredths, so 150 shows "1.50ppm" and the largest
                             ' possible value is 2.55.
-                            CAL_HIGH.Text = (rx_buffer(6) - rx_buffer(6) Mod 100) / 100 & "." & xh0.PadLeft(2, fillChar) & "ppm|" & xh1
+                            CAL_HIGH.Text = (rx_buffer(6) - rx_buffer(6) Mod 100) / 100 & "." & strHighHundredths.PadLeft(2, fillChar) & "ppm|" & strHighReading
                         Case &HA7  'Set Calibration
                             fillChar = "0"c
-                            strSN = rx_buffer(3)
-                            strNo = rx_buffer(4) * 256 + rx_buffer(5)
-                            CAL_LOW.Text = "0." + strSN.PadLeft(2, fillChar) + "ppm|" + strNo
-                            xh0 = rx_buffer(6) Mod 100
-                            xh1 = rx_buffer(7) * 256 + rx_buffer(8)
-                            CAL_HIGH.Text = (rx_buffer(6) - rx_buffer(6) Mod 100) / 100 & "." & xh0.PadLeft(2, fillChar) & "ppm|" & xh1
+                            strLowHundredths = rx_buffer(3)
+                            strLowReading = rx_buffer(4) * 256 + rx_buffer(5)
+                            CAL_LOW.Text = "0." + strLowHundredths.PadLeft(2, fillChar) + "ppm|" + strLowReading
+                            strHighHundredths = rx_buffer(6) Mod 100
+                            strHighReading = rx_buffer(7) * 256 + rx_buffer(8)
+                            CAL_HIGH.Text = (rx_buffer(6) - rx_buffer(6) Mod 100) / 100 & "." & strHighHundredths.PadLeft(2, fillChar) & "ppm|" & strHighReading
                         Case 8  'Get product ID
                             fillChar = "0"c
-                            strSensorModel = rx_buffer(3)
+                            strModel = rx_buffer(3)
                             ' PadLeft only pads, so a serial above 99999 makes the ID longer than
                             ' seven digits.
-                            strSensorSN = rx_buffer(4) * &H100 * &H100 + rx_buffer(5) * &H100 + rx_buffer(6)
-                            ProductID.Text = strSensorModel.PadLeft(2, fillChar)
-                            ProductID.Text += strSensorSN.PadLeft(5, fillChar)
+                            strProductSN = rx_buffer(4) * &H100 * &H100 + rx_buffer(5) * &H100 + rx_buffer(6)
+                            ProductID.Text = strModel.PadLeft(2, fillChar)
+                            ProductID.Text += strProductSN.PadLeft(5, fillChar)
                             ProductID.Text += Chr(rx_buffer(7))
                             ProductID.Text += Chr(rx_buffer(8))
                         Case &HA
@@ -391,11 +374,11 @@ Partial Public Class Diagnostics
                                 PMModuleSN.Text = "----------"
                             Else
                                 strYear = rx_buffer(3)
-                                strHD = rx_buffer(4)
+                                strBatch = rx_buffer(4)
                                 ' A 32-bit serial, high byte first, padded to eight digits.
                                 strSN = rx_buffer(5) * &H100 * &H100 * &H100 + rx_buffer(6) * &H100 * &H100 + rx_buffer(7) * &H100 + rx_buffer(8)
                                 PMModuleSN.Text = strYear.PadLeft(2, fillChar)
-                                PMModuleSN.Text += strHD.PadLeft(2, fillChar)
+                                PMModuleSN.Text += strBatch.PadLeft(2, fillChar)
                                 PMModuleSN.Text += strSN.PadLeft(8, fillChar)
                             End If
                             Write_HCHOSensorSN()
@@ -411,10 +394,10 @@ Partial Public Class Diagnostics
                             If (rx_buffer(3) = &HFF) Then
                                 ProductID.Text = "----------"
                             Else
-                                strID = rx_buffer(3)
-                                strString = rx_buffer(4) * &H100 * &H100 + rx_buffer(5) * &H100 + rx_buffer(6)
-                                ProductID.Text = strID.PadLeft(2, fillChar)
-                                ProductID.Text += strString.PadLeft(5, fillChar)
+                                strModel = rx_buffer(3)
+                                strProductSN = rx_buffer(4) * &H100 * &H100 + rx_buffer(5) * &H100 + rx_buffer(6)
+                                ProductID.Text = strModel.PadLeft(2, fillChar)
+                                ProductID.Text += strProductSN.PadLeft(5, fillChar)
                                 ProductID.Text += Chr(rx_buffer(7))
                                 ProductID.Text += Chr(rx_buffer(8))
                             End If
@@ -427,10 +410,10 @@ Partial Public Class Diagnostics
                                 PMModuleSN.Text = "----------"
                             Else
                                 strYear = rx_buffer(3)
-                                strHD = rx_buffer(4)
+                                strBatch = rx_buffer(4)
                                 strSN = rx_buffer(5) * &H100 * &H100 * &H100 + rx_buffer(6) * &H100 * &H100 + rx_buffer(7) * &H100 + rx_buffer(8)
                                 PMModuleSN.Text = strYear.PadLeft(2, fillChar)
-                                PMModuleSN.Text += strHD.PadLeft(2, fillChar)
+                                PMModuleSN.Text += strBatch.PadLeft(2, fillChar)
                                 PMModuleSN.Text += strSN.PadLeft(8, fillChar)
                             End If
                             Read_HCHOSensorSN()
