@@ -311,7 +311,7 @@ Partial Public Class Diagnostics
                         Case 5  ' Set date and time
                             Configure_Flag = False
                             MessageBox.Show("Date and Time Synchronization Okay!", "Synchronization", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                        Case 6  'Get LCD backlight level
+                        Case 6  'Set LCD backlight level
                             levelValue = rx_buffer(3)
                             ' Levels outside 0 to 2 leave the box unchanged.
                             Select Case levelValue
@@ -325,7 +325,7 @@ Partial Public Class Diagnostics
                             If (Configure_Flag = True) Then
                                 Configure_Flag = False
                             End If
-                        Case &HA6  'Set LCD backlight level
+                        Case &HA6  'Read LCD backlight level
                             Select Case rx_buffer(3)
                                 Case 0
                                     LCDLevelBox.Text = "LEVEL_L"
@@ -337,7 +337,7 @@ Partial Public Class Diagnostics
                             Read_LR()
                             Polling_Flag = True
                             Polling_Time = 0
-                        Case 7  ' Read Calibration
+                        Case 7  ' Set Calibration
                             fillChar = "0"c
                             strLowHundredths = rx_buffer(3)
                             strLowReading = rx_buffer(4) * 256 + rx_buffer(5)
@@ -349,7 +349,7 @@ Partial Public Class Diagnostics
                             ' Byte 6 holds hundredths, so 150 shows "1.50ppm" and the largest
                             ' possible value is 2.55.
                             CAL_HIGH.Text = (rx_buffer(6) - rx_buffer(6) Mod 100) / 100 & "." & strHighHundredths.PadLeft(2, fillChar) & "ppm|" & strHighReading
-                        Case &HA7  'Set Calibration
+                        Case &HA7  'Read Calibration
                             fillChar = "0"c
                             strLowHundredths = rx_buffer(3)
                             strLowReading = rx_buffer(4) * 256 + rx_buffer(5)
@@ -357,7 +357,7 @@ Partial Public Class Diagnostics
                             strHighHundredths = rx_buffer(6) Mod 100
                             strHighReading = rx_buffer(7) * 256 + rx_buffer(8)
                             CAL_HIGH.Text = (rx_buffer(6) - rx_buffer(6) Mod 100) / 100 & "." & strHighHundredths.PadLeft(2, fillChar) & "ppm|" & strHighReading
-                        Case 8  'Get product ID
+                        Case 8  'Write product ID
                             fillChar = "0"c
                             strModel = rx_buffer(3)
                             ' PadLeft only pads, so a serial above 99999 makes the ID longer than
