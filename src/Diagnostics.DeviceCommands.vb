@@ -11,38 +11,38 @@ Partial Public Class Diagnostics
     ''' </summary>
     Public Sub Get_TestRecord()
         Try
-            Dim test As Array
+            Dim txpack As Array
             Dim j As Short
             Dim cs As Short
-            test = Array.CreateInstance(GetType(Byte), 10)
+            txpack = Array.CreateInstance(GetType(Byte), 10)
 
             ' Layout: FC start byte, then the frame length (10), the command, five bytes of CC
             ' filler or parameter, and two checksum bytes.
-            test(0) = &HFC        '75-11
-            test(1) = 10
-            test(2) = &H1
+            txpack(0) = &HFC
+            txpack(1) = 10
+            txpack(2) = &H1
             For j = 3 To 7
-                test(j) = &HCC
+                txpack(j) = &HCC
             Next
             ' Only the first 8 bytes are handed to cs16, so the checksum never covers itself.
-            cs = cs16(test, 8)
+            cs = cs16(txpack, 8)
             ' The checksum goes out high byte first. For cs = &H1234 (4660), byte 9 = 4660 Mod 256
             ' = &H34 and byte 8 = (4660 - 52) / 256 = &H12.
-            test(9) = cs Mod 256
+            txpack(9) = cs Mod 256
             ' Taking away the low byte first makes the division exact. Plain cs / 256 gives a
             ' fraction, and converting it to Byte rounds it, so &H12FF would give &H13.
-            test(8) = (cs - test(9)) / 256
+            txpack(8) = (cs - txpack(9)) / 256
 
-            ' SerialPort.Write takes a Byte(), and test is an untyped Array, so the frame is
+            ' SerialPort.Write takes a Byte(), and txpack is an untyped Array, so the frame is
             ' copied byte by byte.
-            Dim tx2(0 To 9) As Byte
+            Dim txbytes(0 To 9) As Byte
             For j = 0 To 9
-                tx2(j) = test(j)
+                txbytes(j) = txpack(j)
                 ' Hex adds no leading zero, so byte &H01 is logged as "1" and the bytes of the log
                 ' are not all two digits wide.
-                TXBuffer.AppendText(Hex(test(j)) + " ")
+                TXBuffer.AppendText(Hex(txpack(j)) + " ")
             Next
-            SerialPort1.Write(tx2, 0, 10)         '75-11
+            SerialPort1.Write(txbytes, 0, 10)
             TXBuffer.AppendText(vbCrLf)
         Catch ex As Exception
             ' Any exception in the block ends up here, not only a port error, and the form closes.
@@ -54,27 +54,27 @@ Partial Public Class Diagnostics
 
     Public Sub Get_TestRecord_Number()
         Try
-            Dim test As Array
+            Dim txpack As Array
             Dim j As Short
             Dim cs As Short
-            test = Array.CreateInstance(GetType(Byte), 10)
+            txpack = Array.CreateInstance(GetType(Byte), 10)
 
-            test(0) = &HFC    '16
-            test(1) = 10
-            test(2) = &HA1      'SYSPARA3     A1H        读记录编号：PC->试验机
+            txpack(0) = &HFC
+            txpack(1) = 10
+            txpack(2) = &HA1    'SYSPARA3     A1H        读记录编号：PC->试验机
             For j = 3 To 7
-                test(j) = &HCC
+                txpack(j) = &HCC
             Next
-            cs = cs16(test, 8)
-            test(9) = cs Mod 256
-            test(8) = (cs - test(9)) / 256
+            cs = cs16(txpack, 8)
+            txpack(9) = cs Mod 256
+            txpack(8) = (cs - txpack(9)) / 256
 
-            Dim tx2(0 To 9) As Byte
+            Dim txbytes(0 To 9) As Byte
             For j = 0 To 9
-                tx2(j) = test(j)
-                TXBuffer.AppendText(Hex(test(j)) + " ")
+                txbytes(j) = txpack(j)
+                TXBuffer.AppendText(Hex(txpack(j)) + " ")
             Next
-            SerialPort1.Write(tx2, 0, 10)         '75-16
+            SerialPort1.Write(txbytes, 0, 10)
             TXBuffer.AppendText(vbCrLf)
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", _
@@ -85,31 +85,31 @@ Partial Public Class Diagnostics
 
     Public Sub Clear_TestRecord()
         Try
-            Dim test As Array
+            Dim txpack As Array
             Dim j As Short
             Dim cs As Short
-            test = Array.CreateInstance(GetType(Byte), 10)
+            txpack = Array.CreateInstance(GetType(Byte), 10)
 
-            test(0) = &HFC
-            test(1) = 10
-            test(2) = &HA2      'SYSPARA4     A2H         清除记录指令：PC->试验机
+            txpack(0) = &HFC
+            txpack(1) = 10
+            txpack(2) = &HA2    'SYSPARA4     A2H         清除记录指令：PC->试验机
             For j = 3 To 7
-                test(j) = &HCC
+                txpack(j) = &HCC
             Next
-            cs = cs16(test, 8)
-            test(9) = cs Mod 256
-            test(8) = (cs - test(9)) / 256
+            cs = cs16(txpack, 8)
+            txpack(9) = cs Mod 256
+            txpack(8) = (cs - txpack(9)) / 256
 
             For j = 0 To 9
-                TXBuffer.AppendText(Hex(test(j)) + " ")
+                TXBuffer.AppendText(Hex(txpack(j)) + " ")
             Next
             TXBuffer.AppendText(vbCrLf)
 
-            Dim tx2(0 To 9) As Byte
+            Dim txbytes(0 To 9) As Byte
             For j = 0 To 9
-                tx2(j) = test(j)
+                txbytes(j) = txpack(j)
             Next
-            SerialPort1.Write(tx2, 0, 10)
+            SerialPort1.Write(txbytes, 0, 10)
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", _
             MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -119,27 +119,27 @@ Partial Public Class Diagnostics
 
     Public Sub Firmware_Upgrade()
         Try
-            Dim test As Array
+            Dim txpack As Array
             Dim j As Short
             Dim cs As Short
-            test = Array.CreateInstance(GetType(Byte), 10)
+            txpack = Array.CreateInstance(GetType(Byte), 10)
 
-            test(0) = &HFC     '4
-            test(1) = 10
-            test(2) = &H4      '固件的更新
+            txpack(0) = &HFC
+            txpack(1) = 10
+            txpack(2) = &H4    '固件的更新
             For j = 3 To 7
-                test(j) = &HCC
+                txpack(j) = &HCC
             Next
-            cs = cs16(test, 8)
-            test(9) = cs Mod 256
-            test(8) = (cs - test(9)) / 256
+            cs = cs16(txpack, 8)
+            txpack(9) = cs Mod 256
+            txpack(8) = (cs - txpack(9)) / 256
 
-            Dim tx2(0 To 9) As Byte
+            Dim txbytes(0 To 9) As Byte
             For j = 0 To 9
-                tx2(j) = test(j)
+                txbytes(j) = txpack(j)
             Next
 
-            SerialPort1.Write(tx2, 0, 10)    '固件更新
+            SerialPort1.Write(txbytes, 0, 10)    '固件更新
             ' Update_SW_Flag is set only after both the write and Reset_Sys return. If either one
             ' throws, the flag stays as it was.
             Reset_Sys()
@@ -155,31 +155,31 @@ Partial Public Class Diagnostics
 
     Public Sub Set_LCDLevel()
         Try
-            Dim test As Array
+            Dim txpack As Array
             Dim j As Short
             Dim cs As Short
-            test = Array.CreateInstance(GetType(Byte), 10)
+            txpack = Array.CreateInstance(GetType(Byte), 10)
 
-            test(0) = &HFC
-            test(1) = 10
-            test(2) = &H6      'LCD Lcontrast  屏幕对比度/亮度
+            txpack(0) = &HFC
+            txpack(1) = 10
+            txpack(2) = &H6    'LCD Lcontrast  屏幕对比度/亮度
             ' lcd_level is an Integer stored into a byte. A value outside 0 to 255 fails the
             ' conversion and lands in the catch below.
-            test(3) = lcd_level
+            txpack(3) = lcd_level
             For j = 4 To 7
-                test(j) = &HCC
+                txpack(j) = &HCC
             Next
-            cs = cs16(test, 8)
-            test(9) = cs Mod 256
-            test(8) = (cs - test(9)) / 256
+            cs = cs16(txpack, 8)
+            txpack(9) = cs Mod 256
+            txpack(8) = (cs - txpack(9)) / 256
 
-            Dim tx2(0 To 9) As Byte
+            Dim txbytes(0 To 9) As Byte
             For j = 0 To 9
-                tx2(j) = test(j)
-                TXBuffer.AppendText(Hex(test(j)) + " ")
+                txbytes(j) = txpack(j)
+                TXBuffer.AppendText(Hex(txpack(j)) + " ")
             Next
             TXBuffer.AppendText(vbCrLf)
-            SerialPort1.Write(tx2, 0, 10)
+            SerialPort1.Write(txbytes, 0, 10)
 
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", _
@@ -191,31 +191,31 @@ Partial Public Class Diagnostics
 
     Public Sub Set_HCHOCal()
         Try
-            Dim test As Array
+            Dim txpack As Array
             Dim j As Short
             Dim cs As Short
-            test = Array.CreateInstance(GetType(Byte), 10)
+            txpack = Array.CreateInstance(GetType(Byte), 10)
 
-            test(0) = &HFC
-            test(1) = 10
-            test(2) = &H7        '甲醛
+            txpack(0) = &HFC
+            txpack(1) = 10
+            txpack(2) = &H7      '甲醛
             ' Same range rule as lcd_level: hcho_cal must be 0 to 255, or the conversion throws
             ' into the catch.
-            test(3) = hcho_cal
+            txpack(3) = hcho_cal
             For j = 4 To 7
-                test(j) = &HCC
+                txpack(j) = &HCC
             Next
-            cs = cs16(test, 8)
-            test(9) = cs Mod 256
-            test(8) = (cs - test(9)) / 256
+            cs = cs16(txpack, 8)
+            txpack(9) = cs Mod 256
+            txpack(8) = (cs - txpack(9)) / 256
 
-            Dim tx2(0 To 9) As Byte
+            Dim txbytes(0 To 9) As Byte
             For j = 0 To 9
-                tx2(j) = test(j)
-                TXBuffer.AppendText(Hex(test(j)) + " ")
+                txbytes(j) = txpack(j)
+                TXBuffer.AppendText(Hex(txpack(j)) + " ")
             Next
             TXBuffer.AppendText(vbCrLf)
-            SerialPort1.Write(tx2, 0, 10)
+            SerialPort1.Write(txbytes, 0, 10)
 
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", _
@@ -226,33 +226,33 @@ Partial Public Class Diagnostics
 
     Public Sub Read_LCDLevel()
         Try
-            Dim test As Array
+            Dim txpack As Array
             Dim j As Short
             Dim cs As Short
-            test = Array.CreateInstance(GetType(Byte), 10)
+            txpack = Array.CreateInstance(GetType(Byte), 10)
 
-            test(0) = &HFC
-            test(1) = 10
+            txpack(0) = &HFC
+            txpack(1) = 10
             ' The read command for this setting is A6, and the matching set command is 06.
-            test(2) = &HA6      'LCD Lcontrast   A6    
-            test(3) = &HCC
+            txpack(2) = &HA6    'LCD Lcontrast   A6    
+            txpack(3) = &HCC
             For j = 4 To 7
-                test(j) = &HCC
+                txpack(j) = &HCC
             Next
-            cs = cs16(test, 8)
-            test(9) = cs Mod 256
-            test(8) = (cs - test(9)) / 256
+            cs = cs16(txpack, 8)
+            txpack(9) = cs Mod 256
+            txpack(8) = (cs - txpack(9)) / 256
 
             For j = 0 To 9
-                TXBuffer.AppendText(Hex(test(j)) + " ")
+                TXBuffer.AppendText(Hex(txpack(j)) + " ")
             Next
             TXBuffer.AppendText(vbCrLf)
 
-            Dim txbyte(0 To 9) As Byte
+            Dim txbytes(0 To 9) As Byte
             For j = 0 To 9
-                txbyte(j) = test(j)
+                txbytes(j) = txpack(j)
             Next
-            SerialPort1.Write(txbyte, 0, 10)
+            SerialPort1.Write(txbytes, 0, 10)
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", _
             MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -262,28 +262,28 @@ Partial Public Class Diagnostics
 
     Public Sub Read_HCHO_ParameterCal()
         Try
-            Dim test As Array
+            Dim txpack As Array
             Dim j As Short
             Dim cs As Short
-            test = Array.CreateInstance(GetType(Byte), 10)
+            txpack = Array.CreateInstance(GetType(Byte), 10)
 
-            test(0) = &HFC
-            test(1) = 10
-            test(2) = &HA7
+            txpack(0) = &HFC
+            txpack(1) = 10
+            txpack(2) = &HA7
             For j = 3 To 7
-                test(j) = &HCC
+                txpack(j) = &HCC
             Next
-            cs = cs16(test, 8)
-            test(9) = cs Mod 256
-            test(8) = (cs - test(9)) / 256
+            cs = cs16(txpack, 8)
+            txpack(9) = cs Mod 256
+            txpack(8) = (cs - txpack(9)) / 256
 
-            Dim tx2(0 To 9) As Byte
+            Dim txbytes(0 To 9) As Byte
             For j = 0 To 9
-                tx2(j) = test(j)
-                TXBuffer.AppendText(Hex(test(j)) + " ")
+                txbytes(j) = txpack(j)
+                TXBuffer.AppendText(Hex(txpack(j)) + " ")
             Next
             TXBuffer.AppendText(vbCrLf)
-            SerialPort1.Write(tx2, 0, 10)
+            SerialPort1.Write(txbytes, 0, 10)
 
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", _
