@@ -67,7 +67,7 @@ Partial Public Class Diagnostics
     End Sub
 
     ''' <summary>
-    ''' Sends a 10-byte read-last-record frame.
+    ''' Sends a 10-byte frame that reads the factory curve (AF).
     ''' </summary>
     Public Sub Read_LR()
         Dim cs As Short
@@ -77,7 +77,7 @@ Partial Public Class Diagnostics
             txpack = Array.CreateInstance(GetType(Byte), 10)
             txpack(0) = &HFC
             txpack(1) = &HA
-            'Read Last Record command
+            'Read Factory set command
             txpack(2) = &HAF
             ' Bytes 3 to 7 carry no data and are filled with 0xCC.
             For i = 3 To 7
