@@ -74,7 +74,7 @@ Partial Public Class Diagnostics
     Private Sub SetVdc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetVdc.Click
         Dim data As Array
         Dim i As Int16
-        Dim crc As Int16
+        Dim cs As Int16
         SetVdc.Enabled = False
 
         Try
@@ -97,11 +97,11 @@ Partial Public Class Diagnostics
             For i = 4 To 7
                 data(i) = 85
             Next
-            crc = cs16(data, 8)
-            ' The checksum goes low byte first. For crc 4660 (0x1234), byte 8 is 52 (0x34) and
+            cs = cs16(data, 8)
+            ' The checksum goes low byte first. For cs 4660 (0x1234), byte 8 is 52 (0x34) and
             ' byte 9 is 18 (0x12).
-            data(8) = crc Mod 256
-            data(9) = ((crc - (crc Mod 256)) / 256)
+            data(8) = cs Mod 256
+            data(9) = ((cs - (cs Mod 256)) / 256)
         Catch ex As Exception
             ' Any exception while building the frame shows this message and closes the form.
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -116,7 +116,7 @@ Partial Public Class Diagnostics
     Private Sub EnBUZ_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnBUZ.Click
         Dim data As Array
         Dim i As Int16
-        Dim crc As Int16
+        Dim cs As Int16
         EnBUZ.Enabled = False
 
         ' The flag is toggled before the frame is built. Byte 3 carries the new state, and the
@@ -138,9 +138,9 @@ Partial Public Class Diagnostics
             For i = 4 To 7
                 data(i) = 85
             Next
-            crc = cs16(data, 8)
-            data(8) = crc Mod 256
-            data(9) = ((crc - (crc Mod 256)) / 256)
+            cs = cs16(data, 8)
+            data(8) = cs Mod 256
+            data(9) = ((cs - (cs Mod 256)) / 256)
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Close()
@@ -153,7 +153,7 @@ Partial Public Class Diagnostics
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         ' SelectedIndex 0 to 8 maps to 25 through 135. Any other index, including -1 when nothing
         ' is selected, leaves VDC_SET unchanged.
-        Select Case CShort(ComboBox2.SelectedIndex + 1)
+        Select Case ComboBox2.SelectedIndex + 1
             Case 1
                 VDC_SET = 25
             Case 2
@@ -180,7 +180,7 @@ Partial Public Class Diagnostics
     Private Sub EnableVDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnableVDC.Click
         Dim data As Array
         Dim i As Int16
-        Dim crc As Int16
+        Dim cs As Int16
         EnableVDC.Enabled = False
         ' This uses the same toggle order as the buzzer: the new state is sent, and the caption
         ' offers the opposite action.
@@ -201,9 +201,9 @@ Partial Public Class Diagnostics
             For i = 4 To 7
                 data(i) = 85
             Next
-            crc = cs16(data, 8)
-            data(8) = crc Mod 256
-            data(9) = ((crc - (crc Mod 256)) / 256)
+            cs = cs16(data, 8)
+            data(8) = cs Mod 256
+            data(9) = ((cs - (cs Mod 256)) / 256)
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Close()
@@ -220,11 +220,11 @@ Partial Public Class Diagnostics
     Private Sub PWMUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PWMUpdate.Click
         Dim data As Array
         Dim i As Int16
-        Dim crc As Int16
+        Dim cs As Int16
         Dim DCSET As Integer
         PWMUpdate.Enabled = False
 
-        DCSET = Convert.ToInt32(DutyCycVal.Value)
+        DCSET = DutyCycVal.Value
         Try
 
             data = Array.CreateInstance(GetType(Byte), 10)
@@ -244,9 +244,9 @@ Partial Public Class Diagnostics
             For i = 5 To 7
                 data(i) = 85
             Next
-            crc = cs16(data, 8)
-            data(8) = crc Mod 256
-            data(9) = ((crc - (crc Mod 256))) / 256
+            cs = cs16(data, 8)
+            data(8) = cs Mod 256
+            data(9) = ((cs - (cs Mod 256))) / 256
         Catch ex As Exception
             MessageBox.Show("Port configuration failure. Please restart this software!", "Diagnostics", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Close()
@@ -260,12 +260,9 @@ Partial Public Class Diagnostics
         Button5.Enabled = False
         ' The tool path is built from the current working directory, which need not be the folder
         ' holding this program.
-        Dim str As String = "\HIDBootloader.exe"
         Dim exeFileName As String
 
-        exeFileName = Directory.GetCurrentDirectory()
-
-        exeFileName += str
+        exeFileName = Directory.GetCurrentDirectory() + "\HIDBootloader.exe"
 
         If System.IO.File.Exists(exeFileName) Then
             System.Diagnostics.Process.Start(exeFileName)
@@ -419,12 +416,9 @@ Partial Public Class Diagnostics
     Private Sub LoadTestFirmware_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadTestFirmware.Click
         LoadTestFirmware.Enabled = False
 
-        Dim str As String = "\LoadTest.exe"
         Dim exeFileName As String
 
-        exeFileName = Directory.GetCurrentDirectory()
-
-        exeFileName += str
+        exeFileName = Directory.GetCurrentDirectory() + "\LoadTest.exe"
 
         If System.IO.File.Exists(exeFileName) Then
             System.Diagnostics.Process.Start(exeFileName)
@@ -508,7 +502,7 @@ Partial Public Class Diagnostics
         Timer1.Enabled = True
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Test.Click
+    Private Sub Test_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Test.Click
 
         Test.Enabled = False
 
