@@ -12,7 +12,7 @@ Partial Public Class Diagnostics
     ''' </summary>
     Private USB_Port As Integer, Port_Flag, DisCon_Flag, Update_Flag, data_flag, Enable_Cfg, Unit_Flag As Boolean 'serial port flow control 
     Private Port_CON_Times As Integer
-    Private com_port As Integer    'Com port not open flag
+    Private com_port As Integer    'Index of the next port the scan tries
     Private Tab_Index As Short    'First tab in focus
     Private LogOpen_flag As Boolean     'Log file open flag
     Private LogSave_flag As Boolean     'Log file save flag
